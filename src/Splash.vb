@@ -1,0 +1,4 @@
+Public Class Splash
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -51,6 +51,8 @@ Public Class Maintain
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'unregister when you are closing
         UnregisterHotKey(Me.Handle, id)
+        'remove the tray icon now, not in its finalizer at exit
+        NotifyIcon1.Dispose()
     End Sub
 
     Private Function RegisterHotKey(ByVal hWnd As IntPtr, ByVal key As Keys, _

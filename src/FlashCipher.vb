@@ -69,6 +69,9 @@ Public Class FlashCipher
                         "確認", MessageBoxButtons.OK, MessageBoxIcon.Question)
                 Exit Sub
             End If
+            If PasswdOK = 2 Then
+                Exit Sub
+            End If
 
             ' 共有鍵の入力
             Dim sharedinput As New SharedkeyInput

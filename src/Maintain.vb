@@ -18,14 +18,14 @@ Public Class Maintain
     Private Declare Function OpenClipboard Lib "user32" (ByVal hwnd As Integer) As Integer
     Private Declare Function CloseClipboard Lib "user32" () As Integer
     Private Declare Function EmptyClipboard Lib "user32" () As Integer
-    Declare Function GetForegroundWindow Lib "USER32" () As Long
-    Declare Function SetFocusAPI Lib "USER32" Alias "SetFocus" (ByVal hWnd As Long) As Long
-    Declare Function SetActiveWindow Lib "USER32" (ByVal hWnd As Long) As Long
+    Declare Function GetForegroundWindow Lib "USER32" () As IntPtr
+    Declare Function SetFocusAPI Lib "USER32" Alias "SetFocus" (ByVal hWnd As IntPtr) As IntPtr
+    Declare Function SetActiveWindow Lib "USER32" (ByVal hWnd As IntPtr) As IntPtr
     <System.Runtime.InteropServices.DllImport("user32")> Private Shared Function RegisterHotKey(ByVal hWnd As IntPtr, ByVal id As Integer, ByVal fsModifier As Integer, ByVal vk As Integer) As Integer
     End Function
     <System.Runtime.InteropServices.DllImport("user32")> Private Shared Function UnregisterHotKey(ByVal hWnd As IntPtr, ByVal id As Integer) As Integer
     End Function
-    Private id As Integer
+    Private id, lid As Integer
     Private rlParam, llParam As IntPtr
 
 #End Region
@@ -45,12 +45,13 @@ Public Class Maintain
         RegisterHotKey(Me.Handle, Keys.Right, _
         KeyModifiers.Alt Or KeyModifiers.Control, id, rlParam)
         RegisterHotKey(Me.Handle, Keys.Left, _
-        KeyModifiers.Alt Or KeyModifiers.Control, id, llParam)
+        KeyModifiers.Alt Or KeyModifiers.Control, lid, llParam)
     End Sub
 
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'unregister when you are closing
         UnregisterHotKey(Me.Handle, id)
+        UnregisterHotKey(Me.Handle, lid)
         'remove the tray icon now, not in its finalizer at exit
         NotifyIcon1.Dispose()
     End Sub
@@ -70,7 +71,7 @@ Public Class Maintain
             If m.LParam.Equals(rlParam) Then
 
                 Dim str As String
-                Dim k As Long
+                Dim k As IntPtr
                 k = GetForegroundWindow()
 
                 'clear clipboard
@@ -194,6 +195,9 @@ Public Class Maintain
         If PasswdOK = 0 Then
             MessageBox.Show("パスワードが8文字未満なのでウィンドウを閉じます．", _
                             "確認", MessageBoxButtons.OK, MessageBoxIcon.Question)
+            Exit Sub
+        End If
+        If PasswdOK = 2 Then
             Exit Sub
         End If
 

@@ -105,7 +105,7 @@ Module Module1
             objStreamReader.Close()
             objCStream.Close()
         Catch
-            retstr = 0
+            retstr = Nothing
         End Try
         objMStream.Close()
         Return retstr

@@ -15,11 +15,8 @@ Public Class FlashCipher
     ' The main entry point for the application.
     <STAThread()> Public Shared Sub Main()
 
-        ' flag for debug
-        Dim DEBUG As Boolean = True
-
         ' check of key exists
-        If (File.Exists(CurDir() + "\sharedkey.ini") = DEBUG) Then
+        If File.Exists(CurDir() + "\sharedkey.ini") Then
 
             '共有鍵の入ったファイルある場合
 

@@ -40,7 +40,7 @@ Public Class Maintain
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Maintain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'register the hotkey
         RegisterHotKey(Me.Handle, Keys.Right, _
         KeyModifiers.Alt Or KeyModifiers.Control, id, rlParam)
@@ -48,7 +48,7 @@ Public Class Maintain
         KeyModifiers.Alt Or KeyModifiers.Control, lid, llParam)
     End Sub
 
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Maintain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'unregister when you are closing
         UnregisterHotKey(Me.Handle, id)
         UnregisterHotKey(Me.Handle, lid)
